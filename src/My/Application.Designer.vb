@@ -1,0 +1,13 @@
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.Windows_7_Branding_changer.Form1
+        End Sub
+    End Class
+End Namespace
