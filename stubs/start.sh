@@ -13,7 +13,7 @@ stubs=$(cd "$(dirname "$0")" && pwd)
   gcc -shared -fPIC -DCMD="\"$stubs/cmd.sh\"" -o "$stubs/bat.so" "$stubs/bat.c" -ldl
 export LD_PRELOAD="$stubs/bat.so"
 [ $# -eq 0 ] || exec "$@"
-dotnet build --nologo -v q "$stubs/../src" > /dev/null
+dotnet build --nologo -v q "$stubs/../src"
 cd "$stubs/../src/bin/Debug/net48"
 [ -f '\Branding\Basebrd\Basebrd.dll' ] || convert-im6.q16 -size 350x50 xc:white \
   -type TrueColorAlpha -define bmp3:alpha=true 'BMP3:\Branding\Basebrd\Basebrd.dll'
