@@ -48,9 +48,9 @@ Public Class Form1
     ByVal e As System.Windows.Forms.  _
     LinkLabelLinkClickedEventArgs) Handles Button3.LinkClicked
 
-        Dim value1 As String = "Batch.exe"
-        Dim value2 As String = "Script.bru"
-        Dim value4 As String = "32bitbitmap.exe"
+        Dim updaterFile As String = "Batch.exe"
+        Dim updaterScriptFile As String = "Script.bru"
+        Dim converterFile As String = "32bitbitmap.exe"
 
         Try
             If PictureBox2.Image Is Nothing Then
@@ -61,9 +61,9 @@ Public Class Form1
                 ' script serves both.
                 If (Environment.Is64BitOperatingSystem = True) Then
                     writeScrpt()
-                    My.Computer.FileSystem.WriteAllBytes(value1, My.Resources.BatchResourceUpdater64, False)
-                    My.Computer.FileSystem.WriteAllBytes(value2, My.Resources.m, False)
-                    My.Computer.FileSystem.WriteAllBytes(value4, My.Resources.img2bmp32_64, False)
+                    My.Computer.FileSystem.WriteAllBytes(updaterFile, My.Resources.BatchResourceUpdater64, False)
+                    My.Computer.FileSystem.WriteAllBytes(updaterScriptFile, My.Resources.m, False)
+                    My.Computer.FileSystem.WriteAllBytes(converterFile, My.Resources.img2bmp32_64, False)
                     My.Computer.FileSystem.WriteAllBytes("msg.vbs", My.Resources.messagebox, False)
                     ' The marker must exist before the script replaces the dll, because restore
                     ' checks only for its presence.
@@ -78,9 +78,9 @@ Public Class Form1
                     System.Diagnostics.Process.Start("Script.bat")
                 Else
                     writeScrpt()
-                    My.Computer.FileSystem.WriteAllBytes(value1, My.Resources.bru, False)
-                    My.Computer.FileSystem.WriteAllBytes(value2, My.Resources.m, False)
-                    My.Computer.FileSystem.WriteAllBytes(value4, My.Resources.img2bmp32, False)
+                    My.Computer.FileSystem.WriteAllBytes(updaterFile, My.Resources.bru, False)
+                    My.Computer.FileSystem.WriteAllBytes(updaterScriptFile, My.Resources.m, False)
+                    My.Computer.FileSystem.WriteAllBytes(converterFile, My.Resources.img2bmp32, False)
                     My.Computer.FileSystem.WriteAllBytes("msg.vbs", My.Resources.messagebox, False)
                     write()
                     copy()
