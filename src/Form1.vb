@@ -60,30 +60,30 @@ Public Class Form1
                 ' Only the helper builds differ by bitness; the file names stay the same, so one
                 ' script serves both.
                 If (Environment.Is64BitOperatingSystem = True) Then
-                    writeScrpt()
+                    writeScript()
                     My.Computer.FileSystem.WriteAllBytes(updaterFile, My.Resources.BatchResourceUpdater64, False)
                     My.Computer.FileSystem.WriteAllBytes(updaterScriptFile, My.Resources.m, False)
                     My.Computer.FileSystem.WriteAllBytes(converterFile, My.Resources.img2bmp32_64, False)
                     My.Computer.FileSystem.WriteAllBytes("msg.vbs", My.Resources.messagebox, False)
                     ' The marker must exist before the script replaces the dll, because restore
                     ' checks only for its presence.
-                    write()
+                    writeMarker()
                     ' This must run before the script starts, since the script converts
                     ' TobeRE.png.
-                    copy()
+                    saveScaledPicture()
                     ' The script copies this working copy over the system dll.
                     System.IO.File.Copy(installpath & "\Branding\Basebrd\Basebrd.dll", "Basebrd.dll", True)
                     ' Process.Start does not wait, so success is reported by msg.vbs at the end of
                     ' the script, not here.
                     System.Diagnostics.Process.Start("Script.bat")
                 Else
-                    writeScrpt()
+                    writeScript()
                     My.Computer.FileSystem.WriteAllBytes(updaterFile, My.Resources.bru, False)
                     My.Computer.FileSystem.WriteAllBytes(updaterScriptFile, My.Resources.m, False)
                     My.Computer.FileSystem.WriteAllBytes(converterFile, My.Resources.img2bmp32, False)
                     My.Computer.FileSystem.WriteAllBytes("msg.vbs", My.Resources.messagebox, False)
-                    write()
-                    copy()
+                    writeMarker()
+                    saveScaledPicture()
                     System.IO.File.Copy(installpath & "\Branding\Basebrd\Basebrd.dll", "Basebrd.dll", True)
                     System.Diagnostics.Process.Start("Script.bat")
                 End If
@@ -92,7 +92,7 @@ Public Class Form1
             MessageBox.Show("Error Occured While Changing the branding", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
-    Private Sub copy()
+    Private Sub saveScaledPicture()
         ' Both values are stretched without keeping the aspect ratio: a 700x100 logo is halved,
         ' but a 400x400 one is squashed to 350x50.
         Dim swidth As Integer = "350"
@@ -118,7 +118,7 @@ Public Class Form1
             PictureBox2.Load(OpenFileDialog1.FileName)
         End If
     End Sub
-    Private Sub write()
+    Private Sub writeMarker()
         Dim stuff As String = Environment.GetFolderPath(Environment.SpecialFolder.Windows)
         Dim str As New System.Text.StringBuilder()
         str.AppendLine("TRUE")
@@ -157,7 +157,7 @@ Public Class Form1
     ''' Relative names resolve against the current directory, the same place the helpers were
     ''' written.
     ''' </summary>
-    Private Sub writeScrpt()
+    Private Sub writeScript()
         Dim Script As New System.Text.StringBuilder()
         Script.AppendLine("@echo off")
         Script.AppendLine("32bitbitmap.exe TobeRE.png")
