@@ -6,12 +6,14 @@
 # The stand-in files: \Branding\Basebrd\Basebrd.dll stands in for Windows' branding library and
 # holds its bitmap as a plain BMP, at first blank; \oobe\background.bmp is a blank logon
 # background. Mono reports the Windows and System folders as "", so these are file names.
+# Windows always has a Desktop folder; Mono's file dialog stops on an error box without one.
 set -e
 stubs=$(cd "$(dirname "$0")" && pwd)
 [ -n "${DISPLAY:-}" ] || exec xvfb-run -a -s '-screen 0 800x600x24' sh "$0" "$@"
 [ "$stubs/bat.so" -nt "$stubs/bat.c" ] ||
   gcc -shared -fPIC -DCMD="\"$stubs/cmd.sh\"" -o "$stubs/bat.so" "$stubs/bat.c" -ldl
 export LD_PRELOAD="$stubs/bat.so"
+mkdir -p "$HOME/Desktop"
 [ $# -eq 0 ] || exec "$@"
 dotnet build --nologo -v q "$stubs/../src"
 cd "$stubs/../src/bin/Debug/net48"
