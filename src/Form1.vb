@@ -95,19 +95,18 @@ Public Class Form1
     Private Sub saveScaledPicture()
         ' Both values are stretched without keeping the aspect ratio: a 700x100 logo is halved,
         ' but a 400x400 one is squashed to 350x50.
-        Dim swidth As Integer = "350"
-        Dim sheight As Integer = "50"
+        Dim swidth As Integer = 350
+        Dim sheight As Integer = 50
 
         PictureBox2.Height = sheight
         PictureBox2.Width = swidth
         Dim bm As New Bitmap(PictureBox2.Image, swidth, sheight)
         PictureBox2.Image = bm
         Dim fLocation As String = "TobeRE.png"
-        Dim tmpimage As Image = PictureBox2.Image
         PictureBox2.Image.Save(fLocation, System.Drawing.Imaging.ImageFormat.Png)
         ' This puts back the 360x54 preview size set in the designer.
-        PictureBox2.Height = "54"
-        PictureBox2.Width = "360"
+        PictureBox2.Height = 54
+        PictureBox2.Width = 360
     End Sub
 
 
@@ -119,11 +118,10 @@ Public Class Form1
         End If
     End Sub
     Private Sub writeMarker()
-        Dim stuff As String = Environment.GetFolderPath(Environment.SpecialFolder.Windows)
         Dim str As New System.Text.StringBuilder()
         str.AppendLine("TRUE")
         ' Only the file's existence is checked, so its content does not matter.
-        Using sw As New System.IO.StreamWriter(stuff & "\IFSOBACKUP.txt")
+        Using sw As New System.IO.StreamWriter(installpath & "\IFSOBACKUP.txt")
             sw.Write(str.ToString)
         End Using
     End Sub
